@@ -1,6 +1,5 @@
 Module modMain
 	Public Sub Main()
-		Application.EnableVisualStyles()
 		Using oSettings As New frmCSTSettings
 			oSettings.ShowDialog()
 		End Using
