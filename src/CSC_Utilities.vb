@@ -15,7 +15,7 @@ Module CSC_Utilities
 	End Function
 
 	'posts the values to a page of the service and returns its answer's NAME=VALUE lines, or Nothing with the reason in sError
-	Private Function PostData(ByVal sURL As String, ByVal oValues As NameValueCollection, ByRef sError As String) As NameValueCollection
+	Private Function PostData(ByVal sURL As String, ByVal oValues As NameValueCollection, Optional ByRef sError As String = Nothing) As NameValueCollection
 		Dim sBase As String = Environ("CST_SERVICE_URL")
 		If sBase <> "" And sURL.StartsWith(sServiceURL) Then sURL = sBase & sURL.Substring(Len(sServiceURL))
 		Try
@@ -55,8 +55,7 @@ Module CSC_Utilities
 	'asks the service about the association of the account with a keycode (mtypeID 1: sAssociatedKeycode; 2: none, the account's strCSTID);
 	'bValid: 1 associated (strCSTID), 2 to be set, 3/4 not yet (sAssociatedKeycode to save), 5 refused
 	Public Function GetCSTAssociation(ByVal mtypeID As Integer, ByRef strCSTID As String, ByRef sAssociatedKeycode As String, ByRef sCSTInfo As String, ByRef bValid As String, ByVal sLoginName As String) As Boolean
-		Dim sError As String = ""
-		Dim oAnswer As NameValueCollection = PostData(sServiceURL & "getcstassoc.aspx", New NameValueCollection From {{"typeid", CStr(mtypeID)}, {"cstid", strCSTID}, {"keycode", sAssociatedKeycode}, {"username", sLoginName}}, sError)
+		Dim oAnswer As NameValueCollection = PostData(sServiceURL & "getcstassoc.aspx", New NameValueCollection From {{"typeid", CStr(mtypeID)}, {"cstid", strCSTID}, {"keycode", sAssociatedKeycode}, {"username", sLoginName}})
 		If oAnswer Is Nothing Then Return False
 		bValid = oAnswer("VALID")
 		strCSTID = oAnswer("CSTID")
@@ -67,8 +66,7 @@ Module CSC_Utilities
 
 	'sets the association; sCSTInfo comes back as the account's CSTID when set, 0 when not
 	Public Function SetCSTAssociation(ByVal strCSTID As String, ByVal sAssociatedKeycode As String, ByRef sCSTInfo As String, ByVal sLoginName As String) As Boolean
-		Dim sError As String = ""
-		Dim oAnswer As NameValueCollection = PostData(sServiceURL & "setcstassoc.aspx", New NameValueCollection From {{"cstid", strCSTID}, {"keycode", sAssociatedKeycode}, {"username", sLoginName}}, sError)
+		Dim oAnswer As NameValueCollection = PostData(sServiceURL & "setcstassoc.aspx", New NameValueCollection From {{"cstid", strCSTID}, {"keycode", sAssociatedKeycode}, {"username", sLoginName}})
 		If oAnswer Is Nothing Then Return False
 		sCSTInfo = oAnswer("CSTINFO")
 		Return True

@@ -8,14 +8,13 @@ Public Class frmCSTSettingsTests
 	Implements IDisposable
 
 	Private ReadOnly oService As Process
-	Private ReadOnly sServiceURL As String
 
 	Public Sub New()
-		sServiceURL = "http://127.0.0.1:" & FreePort() & "/BS/"
+		Dim iPort As Integer = FreePort()
 		Dim sDir As String = Path.GetDirectoryName(GetType(frmCSTSettingsTests).Assembly.Location)
-		oService = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(sDir, "CSTService.exe") & """ " & New Uri(sServiceURL).Port & " """ & Path.Combine(sDir, "accounts.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+		oService = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(sDir, "CSTService.exe") & """ " & iPort & " """ & Path.Combine(sDir, "accounts.txt") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
 		oService.StandardOutput.ReadLine() 'listening
-		Environment.SetEnvironmentVariable("CST_SERVICE_URL", sServiceURL)
+		Environment.SetEnvironmentVariable("CST_SERVICE_URL", "http://127.0.0.1:" & iPort & "/BS/")
 		Try
 			DeleteSetting(CSC_Utilities.Get_sVersion())
 		Catch
