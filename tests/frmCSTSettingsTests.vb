@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Security.Cryptography
 
 'each test: a new stand-in service with the sample accounts, and no saved settings
 Public Class frmCSTSettingsTests
@@ -121,6 +122,8 @@ Public Class frmCSTSettingsTests
 		Validated(Opened("alice", "alice-pass", True))
 		Assert.Equal("alice", Saved("CSTLogin"))
 		Assert.NotEqual("alice-pass", Saved("CSTPWD"))
+		'kept with the user's own key, which the system holds, not with the program's alone
+		Assert.Equal("alice-pass", System.Text.Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(Saved("CSTPWD")), System.Text.Encoding.UTF8.GetBytes("ENCRYPTION_KEY_PLACEHOLDER"), DataProtectionScope.CurrentUser)))
 		Dim oForm As frmCSTSettings = Opened()
 		Assert.Equal("alice", oForm.txtLogin.Text)
 		Assert.Equal("alice-pass", oForm.txtPass.Text)
