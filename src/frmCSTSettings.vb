@@ -38,7 +38,7 @@ Friend Class frmCSTSettings
 
             sLoginResult = CStr(0)
 
-            If CSC_Utilities.GetCSTData("https://auth.example/BS/getcstauth.aspx?username=" + sNewLoginName, sNewLoginName, pData, arrItems, arrData, sLoginResult, sError) Then
+            If CSC_Utilities.GetCSTData("https://auth.example/BS/getcstauth.aspx?username=" + System.Uri.EscapeDataString(sNewLoginName), sNewLoginName, pData, arrItems, arrData, sLoginResult, sError) Then
 
                 If sLoginResult = "1" Then
                     'set success
@@ -160,7 +160,7 @@ Friend Class frmCSTSettings
 
 		Exit Sub
 ErrorHandler: 
-		
+		MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Validate")
 	End Sub
 	
 	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
