@@ -1,5 +1,3 @@
-Imports Microsoft.VisualBasic.Compatibility
-
 Friend Class frmCSTSettings
 	Inherits System.Windows.Forms.Form
 	
@@ -199,18 +197,10 @@ ErrorHandler:
 	
 	
 	Private Sub Image2_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Image2.MouseDown
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		txtPass.PasswordChar = "" & vbNullChar
 	End Sub
 	
 	Private Sub Image2_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Image2.MouseUp
-		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 		txtPass.PasswordChar = "*"
 	End Sub
 	
@@ -237,7 +227,6 @@ ErrorHandler:
 	
 	Private Sub txtPass_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPass.KeyUp
 		Dim KeyCode As Short = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = 13 Then
             Call cmdSave_Click(cmdSave, New System.EventArgs())
         End If
