@@ -34,7 +34,7 @@ Friend Class frmCSTSettings
             pData(1, 1) = "cstpassword"
             pData(1, 2) = sNewPwd
 
-            sLoginResult = CStr(0)
+            sLoginResult = "0"
 
             If CSC_Utilities.GetCSTData("https://auth.example/BS/getcstauth.aspx?username=" + System.Uri.EscapeDataString(sNewLoginName), sNewLoginName, pData, arrItems, arrData, sLoginResult, sError) Then
 
@@ -132,7 +132,7 @@ Friend Class frmCSTSettings
                         End If
 
                         If bAssociateSetup = True Then
-                            intReply = MsgBox("Would you also like to use this account for Saving cases to Alvotra Online?" + Chr(13) + Chr(10) + "If you do this then you will never have to set it up again.", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Set Account for Save to Alvotra Online?")
+                            intReply = MsgBox("Would you also like to use this account for Saving cases to Alvotra Online?" + vbCrLf + "If you do this then you will never have to set it up again.", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Set Account for Save to Alvotra Online?")
                             If intReply = MsgBoxResult.Yes Then
                                 Call BSREgSettings.SaveBSSetting(sVersion, "Preferences", "ASSOCIATEDKEYCODE", CStr(sAssociatedKeycode))
                             End If
@@ -146,11 +146,11 @@ Friend Class frmCSTSettings
                     Me.Hide()
                 Else
                     'failure
-                    MsgBox("Invalid username or password" & Chr(13) & Chr(10) & sError, MsgBoxStyle.Exclamation, "Invalid Login")
+                    MsgBox("Invalid username or password" & vbCrLf & sError, MsgBoxStyle.Exclamation, "Invalid Login")
                 End If
             Else
                 'No connection
-                MsgBox("Invalid username or password" & Chr(13) & Chr(10) & sError, MsgBoxStyle.Exclamation, "Invalid Login")
+                MsgBox("Invalid username or password" & vbCrLf & sError, MsgBoxStyle.Exclamation, "Invalid Login")
             End If
         Else
             MsgBox("Both a username and password are required.", MsgBoxStyle.Information, "Invalid entry")
@@ -197,7 +197,7 @@ ErrorHandler:
 	
 	
 	Private Sub Image2_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Image2.MouseDown
-		txtPass.PasswordChar = "" & vbNullChar
+		txtPass.PasswordChar = vbNullChar
 	End Sub
 	
 	Private Sub Image2_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Image2.MouseUp
@@ -226,8 +226,7 @@ ErrorHandler:
 	End Sub
 	
 	Private Sub txtPass_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPass.KeyUp
-		Dim KeyCode As Short = eventArgs.KeyCode
-        If KeyCode = 13 Then
+        If eventArgs.KeyCode = Keys.Return Then
             Call cmdSave_Click(cmdSave, New System.EventArgs())
         End If
 	End Sub
