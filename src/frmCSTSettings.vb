@@ -11,9 +11,9 @@ Friend Class frmCSTSettings
 	Private Sub cmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
 		On Error GoTo ErrorHandler
 		
-		Dim x, item As Object
+		Dim item As Object
 		
-		Dim strPWD, sLoginName As String
+		Dim sLoginName As String
         Dim arrItems(0) As String
         Dim sNewPwd As String
         Dim sNewLoginName, sLoginResult, pData(,) As String
@@ -79,10 +79,8 @@ Friend Class frmCSTSettings
                         Dim sError2 As String = "" 'used to log any error codes, so help identify the problem
                         Dim sCSTInfo As Object
                         Dim bValid As Object
-                        Dim bReportNOT As Boolean
 
                         If CSC_Utilities.GetCSTAssociation(mtypeID, strCSTID, sAssociatedKeycode, sCSTInfo, bValid, sLoginName) Then
-                            bReportNOT = False
                             Select Case bValid
                                 Case "1"
                                     If IsNumeric(strCSTID) Then
@@ -174,7 +172,6 @@ ErrorHandler:
 		On Error GoTo ErrorHandler
 		
         Dim strPWD As String
-        Dim ShowError As Boolean
 
 		
 		Check1.CheckState = Windows.Forms.CheckState.Unchecked
