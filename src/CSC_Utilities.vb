@@ -77,10 +77,10 @@ Module CSC_Utilities
 		Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), Get_sVersion() & ".log")
 	End Function
 
-	'writes the item with the date and time to the log file: appended, or as a new log when bFlag is True
-	Public Sub writeLogItem(ByVal sItem As String, ByVal bFlag As Boolean)
+	'writes the item with the date and time to the log file: appended, or as a new log when bNewLog is True
+	Public Sub writeLogItem(ByVal sItem As String, ByVal bNewLog As Boolean)
 		Directory.CreateDirectory(Path.GetDirectoryName(LogFile()))
-		Using oLog As New StreamWriter(LogFile(), Not bFlag)
+		Using oLog As New StreamWriter(LogFile(), Not bNewLog)
 			oLog.WriteLine(Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & sItem)
 		End Using
 	End Sub
