@@ -22,7 +22,8 @@ Module CSC_Utilities
 			Dim oAnswer As New NameValueCollection
 			Using oClient As New WebClient
 				For Each sLine As String In Split(Encoding.UTF8.GetString(oClient.UploadValues(sURL, oValues)), vbLf)
-					If InStr(sLine, "=") > 0 Then oAnswer.Add(Left(sLine, InStr(sLine, "=") - 1), Mid(sLine, InStr(sLine, "=") + 1).TrimEnd(vbCr))
+					Dim iEquals As Integer = InStr(sLine, "=")
+					If iEquals > 0 Then oAnswer.Add(Left(sLine, iEquals - 1), Mid(sLine, iEquals + 1).TrimEnd(vbCr))
 				Next
 			End Using
 			Return oAnswer
@@ -79,8 +80,9 @@ Module CSC_Utilities
 
 	'writes the item with the date and time to the log file: appended, or as a new log when bNewLog is True
 	Public Sub writeLogItem(ByVal sItem As String, ByVal bNewLog As Boolean)
-		Directory.CreateDirectory(Path.GetDirectoryName(LogFile()))
-		Using oLog As New StreamWriter(LogFile(), Not bNewLog)
+		Dim sLogFile As String = LogFile()
+		Directory.CreateDirectory(Path.GetDirectoryName(sLogFile))
+		Using oLog As New StreamWriter(sLogFile, Not bNewLog)
 			oLog.WriteLine(Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & sItem)
 		End Using
 	End Sub

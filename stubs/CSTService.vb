@@ -24,7 +24,8 @@ Module CSTService
 			Dim oForm As New NameValueCollection
 			Using oReader As New StreamReader(oContext.Request.InputStream)
 				For Each sPair As String In oReader.ReadToEnd().Split("&"c)
-					If sPair.Contains("=") Then oForm.Add(Decode(sPair.Split("="c)(0)), Decode(sPair.Split("="c)(1)))
+					Dim sParts() As String = sPair.Split("="c)
+					If sParts.Length > 1 Then oForm.Add(WebUtility.UrlDecode(sParts(0)), WebUtility.UrlDecode(sParts(1)))
 				Next
 			End Using
 			Dim sAnswer As String = Answer(Path.GetFileName(oContext.Request.Url.AbsolutePath), If(oContext.Request.QueryString("username"), oForm("username")), oForm)
@@ -34,10 +35,6 @@ Module CSTService
 			oContext.Response.Close()
 		Loop
 	End Sub
-
-	Private Function Decode(ByVal sValue As String) As String
-		Return Uri.UnescapeDataString(sValue.Replace("+", " "))
-	End Function
 
 	'the answer of a page, NAME=VALUE lines parted by |; Nothing for no such page
 	Private Function Answer(ByVal sPage As String, ByVal sUser As String, ByVal oForm As NameValueCollection) As String
